@@ -370,7 +370,7 @@ Public Class F_Operation
     End Sub
 
     'IDm
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click, FelicaIDmReadToolStripMenuItem.Click
         ' One-off IDm read: continuous polling stops first, one poll fills the ID box, and nothing
         ' is registered. The box is empty if no card was read.
         Timer2.Stop()
