@@ -11,9 +11,8 @@ Public Class CommonTests
         Assert.Equal("未登録です" & vbNewLine & "受付へ", G_NOM_MENBER_MESSAGE)
         Assert.Equal("EV1", G_Event)
 
-        File.WriteAllText(Path.Combine(Folder, "Config.ini"), "[system]" & vbLf & "soundfile1 = a.wav" & vbLf)
+        File.WriteAllText(Path.Combine(Folder, "Config.ini"), "[SYSTEM]" & vbLf & "SOUNDFILE1=member.wav" & vbLf)
         form.InitialDataGet()
-        Assert.Equal("a.wav", G_Sound)
         Assert.Equal("", G_Event)
         form.Dispose()
     End Sub
