@@ -2,7 +2,7 @@ Public Class CommonTests
 
     <Fact>
     Sub SettingsComeFromConfigIni()
-        WriteConfig("1", "EV1")
+        WriteConfig("1")
         Dim form As New F_Operation()
         form.InitialDataGet()
         Assert.Equal("member.wav", G_Sound)

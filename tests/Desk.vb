@@ -8,11 +8,11 @@ Module Desk
     Public ReadOnly Card As String = Environment.GetEnvironmentVariable("FELICA_CARD")
     Public Const MemberIdm As String = "0123456789ABCDEF"
 
-    Sub WriteConfig(ByVal nonMemberMode As String, ByVal eventName As String)
+    Sub WriteConfig(ByVal nonMemberMode As String)
         File.WriteAllText(Path.Combine(Folder, "Config.ini"),
             "[SYSTEM]" & vbLf & "SOUNDFILE1=member.wav" & vbLf & "SOUNDFILE2=nonmember.wav" & vbLf &
             "NON_MEMBER_MODE=" & nonMemberMode & vbLf & "NOM_MENBER_MESSAGE=未登録です|受付へ" & vbLf &
-            "DEFAULT_EVENT=" & eventName & vbLf)
+            "DEFAULT_EVENT=EV1" & vbLf)
     End Sub
 
     Sub WriteMembers()
@@ -48,8 +48,8 @@ Module Desk
     End Sub
 
     ''' <summary>Shows a new main form with a fresh member list and settings, past the trial notice.</summary>
-    Function Open(Optional ByVal nonMemberMode As String = "0", Optional ByVal eventName As String = "EV1") As F_Operation
-        WriteConfig(nonMemberMode, eventName)
+    Function Open(Optional ByVal nonMemberMode As String = "0") As F_Operation
+        WriteConfig(nonMemberMode)
         WriteMembers()
         File.Delete(Card)
         G_SaveID = ""

@@ -9,7 +9,7 @@ Public Class OperationTests
 
     <Fact>
     Sub ProgramStartsAndStaysOpen()
-        WriteConfig("0", "EV1")
+        WriteConfig("0")
         Dim program As Process = Process.Start(New ProcessStartInfo("mono", "SafetyManagerLite.exe") With {.UseShellExecute = False, .WorkingDirectory = Folder})
         Assert.False(program.WaitForExit(5000))
         program.Kill()
