@@ -124,6 +124,10 @@ Public Class F_Operation
         End If
 
         'メイン処理
+        ' Polling pauses while the ID is registered, as on the card path, so no tick registers a
+        ' card while a dialog pumps messages.
+        Dim polling As Boolean = Me.Timer2.Enabled
+        Me.Timer2.Stop()
         If False = MainResist(mapScanID) Then
             MsgBox("記録作成に失敗しました")
         End If
@@ -135,6 +139,7 @@ Public Class F_Operation
         Thread.Sleep(700)
         Me.TextBox1.Text = ""
         Me.TextBox1.BackColor = Color.LightSkyBlue
+        If polling Then Me.Timer2.Start()
 
     End Sub
 
