@@ -122,6 +122,7 @@ Module Common
             Return True
 
         Catch ex As Exception
+            If Not sr Is Nothing Then sr.Close()
             Return False
         End Try
 
@@ -204,7 +205,7 @@ Module Common
     End Function
 
     Function FeliCa_Close() As String
-
+        FeliCa_Close = ""
         Try
             If Felica1.CloseReaderWriter() = 0 Then
                 FeliCa_Close = "FeliCaﾘｰﾀﾞｰのｸﾛｰｽﾞに失敗しました。"
@@ -224,7 +225,6 @@ Module Common
         Catch ex As Exception
 
         End Try
-        FeliCa_Close = ""
     End Function
 
     Function PrintVector(ByRef strTitle As String, _

@@ -27,9 +27,6 @@ Public Class CommonTests
 
         File.WriteAllText(Path.Combine(Folder, "code.csv"), "1000,佐藤花子" & vbCrLf)
         Assert.False(Common.GetMember())
-        ' GetMember leaves the file open when it fails; let the collector close it.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
     End Sub
 
     <Fact>
