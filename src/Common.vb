@@ -187,12 +187,12 @@ Module Common
         Try
             ' A result of 0 from the library means failure. The library must be initialised before
             ' the reader is opened.
-            If Felica1.InitializeLibrary() = 0 Then
+            If Felica.InitializeLibrary() = 0 Then
                 FeliCa_Open = "FeliCaﾗｲﾌﾞﾗﾘの初期化に失敗しました(1)。"
                 Exit Function
             End If
 
-            If Felica1.OpenReaderWriterAuto() = 0 Then
+            If Felica.OpenReaderWriterAuto() = 0 Then
                 FeliCa_Open = "FeliCaﾘｰﾀﾞｰのｵｰﾌﾟﾝに失敗しました。"
                 Exit Function
             End If
@@ -207,12 +207,12 @@ Module Common
     Function FeliCa_Close() As String
         FeliCa_Close = ""
         Try
-            If Felica1.CloseReaderWriter() = 0 Then
+            If Felica.CloseReaderWriter() = 0 Then
                 FeliCa_Close = "FeliCaﾘｰﾀﾞｰのｸﾛｰｽﾞに失敗しました。"
                 Exit Function
             End If
             ' The reader is closed before the library is released.
-            If Felica1.DisposeLibrary() = 0 Then
+            If Felica.DisposeLibrary() = 0 Then
                 FeliCa_Close = "FeliCaﾗｲﾌﾞﾗﾘの終了に失敗しました。"
                 Exit Function
             End If
@@ -221,7 +221,7 @@ Module Common
         End Try
 
         Try
-            Call Felica2.FreeHandle()
+            Call Felica.FreeHandle()
         Catch ex As Exception
 
         End Try
@@ -276,7 +276,7 @@ Module Common
             structCardInformation.lngCardPmm = gchCardPmm.AddrOfPinnedObject().ToInt32()
 
             ' A result of 0 means no card was found, and "" is returned.
-            If Felica1.PollingAndGetCardInformation(structPolling, bytCardNumber(0), structCardInformation) = 0 Then
+            If Felica.PollingAndGetCardInformation(structPolling, bytCardNumber(0), structCardInformation) = 0 Then
                 Exit Function
             Else
                 'カードがかざされた時の処理です。

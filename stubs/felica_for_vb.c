@@ -13,7 +13,7 @@
 #include <stdlib.h>
 #include <string.h>
 
-/* Felica1.vb's StructurePolling and StructureCardInformation */
+/* FelicaLibrary.vb's StructurePolling and StructureCardInformation */
 typedef struct {
     int32_t system_code;
     uint8_t time_slot;

@@ -306,10 +306,10 @@ Public Structure OutputStructureDumb
 End Structure
 
 ''' <summary>
-''' Declare bindings into felica_for_vb.dll; nothing here holds state, and every function returns a
-''' Byte code.
+''' Declare bindings into felica_for_vb.dll; every function returns a Byte code. The pinned buffers'
+''' handles are in FelicaHandles.vb.
 ''' </summary>
-Public Class Felica1
+Partial Public Class Felica
 
 #Region "FeliCaライブラリ・リーダー/ライターコントロールライブラリ共通関数"
 

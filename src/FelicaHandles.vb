@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 
-Public Class Felica2
+Partial Public Class Felica
 
     Public Shared gchSystemCode As GCHandle
     Public Shared gchCardIdm As GCHandle
