@@ -96,8 +96,8 @@ Module Common
         Dim lCnt As Integer = 0
 
         Try
-            If System.IO.File.Exists(GetExeAppPath() + "\code.csv") Then
-                sr = New System.IO.StreamReader(GetExeAppPath() + "\code.csv", System.Text.Encoding.Default)
+            If System.IO.File.Exists(GetExeAppPath() + "\" + G_CodeFile) Then
+                sr = New System.IO.StreamReader(GetExeAppPath() + "\" + G_CodeFile, System.Text.Encoding.Default)
                 Dim Data As String
                 While sr.Peek() >= 0
                     ' The array is grown one slot ahead. On the first line lCnt is 0, the array

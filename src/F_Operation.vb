@@ -71,7 +71,7 @@ Public Class F_Operation
 
             'メンバーリストの取得処理
             If Common.GetMember() = False Then
-                MsgBox("メンバーリストの取得に失敗しました")
+                MsgBox(G_Message002)
                 ' When the member list fails, the button states below are not applied.
                 Exit Sub
             End If
@@ -117,7 +117,7 @@ Public Class F_Operation
         Dim scanID As String            'スキャンID
 
         '末尾チェック
-        If False Then
+        If G_CheckDigit Then
             mapScanID = Me.TextBox_ID.Text.Substring(0, Len(Me.TextBox_ID.Text) - 1)
         Else
             mapScanID = Me.TextBox_ID.Text
@@ -129,7 +129,7 @@ Public Class F_Operation
         Dim polling As Boolean = Me.Timer2.Enabled
         Me.Timer2.Stop()
         If False = MainResist(mapScanID) Then
-            MsgBox("記録作成に失敗しました")
+            MsgBox(G_Message003)
         End If
 
         Me.Button_Barcode.BackColor = Color.Orange
@@ -203,7 +203,7 @@ Public Class F_Operation
             Me.TextBox_ID.Text = ID
             Console.Write("[" + ID + "]" & vbCrLf)
             '末尾チェック
-            If False Then
+            If G_CheckDigit Then
                 mapScanID = ID.Substring(0, Len(ID) - 1)
             Else
                 mapScanID = ID
@@ -211,7 +211,7 @@ Public Class F_Operation
 
             'メイン処理
             If False = MainResist(mapScanID) Then
-                MsgBox("記録作成に失敗しました")
+                MsgBox(G_Message003)
             End If
 
 
@@ -350,7 +350,7 @@ Public Class F_Operation
     '終了ボタン
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Try
-            If MsgBox("終了します", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
+            If MsgBox(G_Message001, MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 Me.Close()
             Else
             End If
@@ -362,7 +362,7 @@ Public Class F_Operation
 
     'ヘルプボタン
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        System.Diagnostics.Process.Start(Common.GetExeAppPath() + "\help.pdf")
+        System.Diagnostics.Process.Start(Common.GetExeAppPath() + "\" + G_HelpURL)
         Me.TextBox_ID.Text = ""
         Me.TextBox_ID.Focus()
     End Sub
@@ -419,7 +419,7 @@ Public Class F_Operation
         Catch ex As Exception
             ' Keys read before a failure keep their new values, and later keys keep their previous
             ' values.
-            MsgBox("Configファイルの読み込みに失敗しました")
+            MsgBox(G_Message007)
         End Try
     End Sub
 
