@@ -67,10 +67,6 @@ Module Common
         Dim objAsm As System.Reflection.Assembly = _
             System.Reflection.Assembly.GetEntryAssembly()
 
-        Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim strClassName As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim strMethodName As String = objStackTrace.GetFrame(0).GetMethod.Name
-
         ' With no entry assembly this returns "", so callers end up with paths like "\code.csv".
         If objAsm Is Nothing Then
             Return ""
@@ -86,10 +82,6 @@ Module Common
     ''' <returns>True: 読み込み成功  False: 読み込み失敗</returns>
     ''' <remarks></remarks>
     Function GetMember() As Boolean
-
-        Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim strClassName As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim strMethodName As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Dim sr As System.IO.StreamReader
         Dim strArray() As String
@@ -150,15 +142,12 @@ Module Common
     Function SearchMember(wMemberCode As String) As Integer
         Dim lCnt As Integer
         Dim FoundFlag As Boolean
-        Dim tmp As String
-
-        tmp = wMemberCode
         FoundFlag = False
 
         ' Stopping at UBound - 1 skips the empty slot that GetMember leaves at the end.
         For lCnt = 0 To UBound(G_MemberArray) - 1
             Debug.Print(lCnt & " " & G_MemberArray(lCnt).Personal_ID)
-            If tmp = G_MemberArray(lCnt).Personal_ID Then
+            If wMemberCode = G_MemberArray(lCnt).Personal_ID Then
                 FoundFlag = True
                 Exit For
             End If

@@ -17,7 +17,7 @@ Public Class F_Operation
         '停止
         Timer2.Stop()
         ' The timer stops before the reader closes, so no tick polls a closed device.
-        Dim result As String = Common.FeliCa_Close()
+        Common.FeliCa_Close()
         Me.Button_FelicaStart.BackColor = Color.Orange
         Me.Button_FelicaStart.Enabled = True
     End Sub
@@ -36,12 +36,6 @@ Public Class F_Operation
 
     'メイン処理(フォーム読み込み)
     Private Sub F_Operation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim thisMethod As System.Reflection.MethodBase = New StackTrace(False).GetFrame(0).GetMethod()
-        Dim ClassName As String = thisMethod.ReflectedType.FullName
-        Dim MethodName As String = thisMethod.Name
-
-        Dim result As String
-
         '初期処理
         InitialDataGet()
 
@@ -92,10 +86,6 @@ Public Class F_Operation
 
     'バーコード入力開始
     Private Sub Button_Barcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Barcode.Click
-        Dim thisMethod As System.Reflection.MethodBase = New StackTrace(False).GetFrame(0).GetMethod()
-        Dim ClassName As String = thisMethod.ReflectedType.FullName
-        Dim MethodName As String = thisMethod.Name
-
         'Eventチェック
         If Me.TextBox_Event.Text <> "" Then
             ' The event name is copied to G_Event on every manual entry.
@@ -114,7 +104,6 @@ Public Class F_Operation
         Me.TextBox1.BackColor = Color.Yellow
 
         Dim mapScanID As String            '複合型スキャンID
-        Dim scanID As String            'スキャンID
 
         '末尾チェック
         If G_CheckDigit Then
@@ -154,7 +143,7 @@ Public Class F_Operation
         Me.Button_FelicaStop.Enabled = True
 
         ' The reader is opened before the timer starts, so the first tick polls an open device.
-        Dim result As String = Common.FeliCa_Open()
+        Common.FeliCa_Open()
         Me.Timer2.Start()
     End Sub
 
@@ -162,7 +151,7 @@ Public Class F_Operation
     Private Sub Button_FelicaStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_FelicaStop.Click
         '停止
         Timer2.Stop()
-        Dim result As String = Common.FeliCa_Close()
+        Common.FeliCa_Close()
         Me.Button_FelicaStart.BackColor = Color.Orange
         Me.Button_FelicaStart.Enabled = True
         Me.Button_FelicaStop.BackColor = Color.Gray
@@ -173,10 +162,6 @@ Public Class F_Operation
 
     'FeliCaポーリング処理
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Dim thisMethod As System.Reflection.MethodBase = New StackTrace(False).GetFrame(0).GetMethod()
-        Dim ClassName As String = thisMethod.ReflectedType.FullName
-        Dim MethodName As String = thisMethod.Name
-
         Dim mapScanID As String            '複合型スキャンID
 
         '進捗表示
@@ -237,16 +222,10 @@ Public Class F_Operation
     ''' <returns>処理結果 true:正常 false:エラー</returns>
     ''' <remarks></remarks>
     Public Function MainResist(ByVal wID As String) As Boolean
-        Dim thisMethod As System.Reflection.MethodBase = New StackTrace(False).GetFrame(0).GetMethod()
-        Dim ClassName As String = thisMethod.ReflectedType.FullName
-        Dim MethodName As String = thisMethod.Name
-
         Dim ArrayMemberInfo(1) As Struct_Member
 
-        Dim Start_DT As DateTime        '処理開始時刻
         Dim rtn As Boolean              '処理戻り値
 
-        Start_DT = Now                  '処理開始時刻
         rtn = True                      'True:正常/False:エラー
 
         ' An empty ID, or the same ID as the last accepted read, returns True with no log, sound
@@ -257,8 +236,6 @@ Public Class F_Operation
         End If
 
         Dim userKG As String = ""      'ユーザー区分
-        Dim userIntID As Integer       'ユーザーID(数値)
-        Dim userStrID As String        'ユーザーID(文字列)
         Dim index As Integer
         Dim isConsole As Boolean        '合同/コンソール判定フラグ
         Dim sound As String             '音声ファイル
@@ -379,7 +356,7 @@ Public Class F_Operation
         ' One-off IDm read: continuous polling stops first, one poll fills the ID box, and nothing
         ' is registered. The box is empty if no card was read.
         Timer2.Stop()
-        Dim result As String = Common.FeliCa_Close()
+        Common.FeliCa_Close()
         Me.Button_FelicaStart.BackColor = Color.Orange
         Me.Button_FelicaStart.Enabled = True
         Me.Button_FelicaStop.BackColor = Color.Gray
@@ -387,7 +364,7 @@ Public Class F_Operation
         Me.TextBox_ID.Text = ""
         Me.TextBox_ID.Focus()
 
-        result = Common.FeliCa_Open()
+        Common.FeliCa_Open()
 
         Dim ID As String
         ID = Common.FeliCa_Polling()
@@ -395,7 +372,7 @@ Public Class F_Operation
         '正常の場合はフェリカID取得、エラーの場合はスキップ
         Me.TextBox_ID.Text = ID
 
-        result = Common.FeliCa_Close()
+        Common.FeliCa_Close()
     End Sub
 
     ''' <summary>
