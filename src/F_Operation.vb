@@ -237,7 +237,7 @@ Public Class F_Operation
 
         Dim userKG As String = ""      'ユーザー区分
         Dim index As Integer
-        Dim isConsole As Boolean        '合同/コンソール判定フラグ
+        Dim isNonMember As Boolean      'メンバー外判定フラグ
         Dim sound As String             '音声ファイル
         Try
 
@@ -250,10 +250,10 @@ Public Class F_Operation
             ' SearchMember returns 0 for no match, otherwise a 1-based position. For example, 3
             ' maps to G_MemberArray(2).
             If index = 0 Then
-                isConsole = True
+                isNonMember = True
                 sound = G_Sound2
             Else
-                isConsole = False
+                isNonMember = False
                 sound = G_Sound
 
                 '名前表示
@@ -284,7 +284,7 @@ Public Class F_Operation
 
             ' The notice appears only when NON_MEMBER_MODE is exactly "1" and the card matched no
             ' member.
-            If G_NON_MEMBER_MODE = "1" And isConsole = True Then
+            If G_NON_MEMBER_MODE = "1" And isNonMember = True Then
                 Dim myNote As NonMember = New NonMember()
                 myNote.ShowDialog()
                 myNote.Dispose()
