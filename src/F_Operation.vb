@@ -222,8 +222,6 @@ Public Class F_Operation
     ''' <returns>処理結果 true:正常 false:エラー</returns>
     ''' <remarks></remarks>
     Public Function MainResist(ByVal wID As String) As Boolean
-        Dim ArrayMemberInfo(1) As Struct_Member
-
         Dim rtn As Boolean              '処理戻り値
 
         rtn = True                      'True:正常/False:エラー
